@@ -1,0 +1,43 @@
+Imports System.Net
+Imports System.Net.Http
+Imports Xunit
+
+' Starts the site through start.sh on a loopback port and stops it after the tests.
+Public Class Site
+    Implements IDisposable
+    ReadOnly Server As Process
+    Public ReadOnly Client As New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False}) With {.BaseAddress = New Uri("http://127.0.0.1:8170/")}
+
+    Public Sub New()
+        Dim info As New ProcessStartInfo("sh", IO.Path.Combine(AppContext.BaseDirectory, "../../../../start.sh"))
+        info.Environment("PORT") = "8170"
+        Server = Process.Start(info)
+        For i = 1 To 60
+            Try
+                If Client.GetAsync("WebForm2.aspx").Result.IsSuccessStatusCode Then Exit For
+            Catch
+            End Try
+            Threading.Thread.Sleep(500)
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Server.Kill(True)
+    End Sub
+End Class
+
+Public Class SiteTests
+    Implements IClassFixture(Of Site)
+    ReadOnly Client As HttpClient
+
+    Public Sub New(site As Site)
+        Client = site.Client
+    End Sub
+
+    <Fact>
+    Public Sub WebForm2AnswersItsPage()
+        Dim answer = Client.GetAsync("WebForm2.aspx").Result
+        Assert.Equal(HttpStatusCode.OK, answer.StatusCode)
+        Assert.Contains("<title>WebForm2</title>", answer.Content.ReadAsStringAsync().Result)
+    End Sub
+End Class
