@@ -23,7 +23,7 @@ Public Class WebForm1
 
     Private Sub butOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butOK.Click
         If txtUser.Text = "Guest" And txtPassword.Text = "<password>" Then
-            Response.Redirect("Webform2.aspx")
+            Response.Redirect("WebForm2.aspx")
         Else
             txtPassword.Text = ""
         End If

@@ -1,5 +1,6 @@
 Imports System.Net
 Imports System.Net.Http
+Imports System.Text.RegularExpressions
 Imports Xunit
 
 ' Starts the site through start.sh on a loopback port and stops it after the tests.
@@ -39,5 +40,28 @@ Public Class SiteTests
         Dim answer = Client.GetAsync("WebForm2.aspx").Result
         Assert.Equal(HttpStatusCode.OK, answer.StatusCode)
         Assert.Contains("<title>WebForm2</title>", answer.Content.ReadAsStringAsync().Result)
+    End Sub
+
+    Function LogIn(password As String) As HttpResponseMessage
+        Dim page = Client.GetStringAsync("WebForm1.aspx").Result
+        Dim fields As New Dictionary(Of String, String) From {{"txtUser", "Guest"}, {"txtPassword", password}, {"butOK", "OK"}}
+        For Each m As Match In Regex.Matches(page, "name=""(__\w+)"" id=""\w+"" value=""([^""]*)""")
+            fields(m.Groups(1).Value) = m.Groups(2).Value
+        Next
+        Return Client.PostAsync("WebForm1.aspx", New FormUrlEncodedContent(fields)).Result
+    End Function
+
+    <Fact>
+    Public Sub GuestWithItsPasswordIsSentToWebForm2()
+        Dim answer = LogIn("<password>")
+        Assert.Equal(HttpStatusCode.Found, answer.StatusCode)
+        Assert.Equal("/WebForm2.aspx", answer.Headers.Location.OriginalString)
+    End Sub
+
+    <Fact>
+    Public Sub WrongPasswordStaysWithThePasswordEmptied()
+        Dim page = LogIn("wrong").Content.ReadAsStringAsync().Result
+        Assert.Contains("value=""Guest"" name=""txtUser""", page)
+        Assert.Contains("<input type=""text"" name=""txtPassword""", page)
     End Sub
 End Class
