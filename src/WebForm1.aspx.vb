@@ -22,7 +22,7 @@ Public Class WebForm1
     End Sub
 
     Private Sub butOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butOK.Click
-        If txtUser.Text = "Guest" And txtPassword.Text = "<password>" Then
+        If txtUser.Text = System.Web.Configuration.WebConfigurationManager.AppSettings("User") And txtPassword.Text = System.Web.Configuration.WebConfigurationManager.AppSettings("Password") Then
             Response.Redirect("WebForm2.aspx")
         Else
             txtPassword.Text = ""
