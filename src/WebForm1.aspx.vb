@@ -23,6 +23,7 @@ Public Class WebForm1
 
     Private Sub butOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butOK.Click
         If txtUser.Text = System.Web.Configuration.WebConfigurationManager.AppSettings("User") And txtPassword.Text = System.Web.Configuration.WebConfigurationManager.AppSettings("Password") Then
+            System.Web.Security.FormsAuthentication.SetAuthCookie(txtUser.Text, False)
             Response.Redirect("WebForm2.aspx")
         Else
             txtPassword.Text = ""

@@ -7,15 +7,15 @@ Imports Xunit
 Public Class Site
     Implements IDisposable
     ReadOnly Server As Process
-    Public ReadOnly Client As New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False}) With {.BaseAddress = New Uri("http://127.0.0.1:8170/")}
 
     Public Sub New()
         Dim info As New ProcessStartInfo("sh", IO.Path.Combine(AppContext.BaseDirectory, "../../../../start.sh"))
         info.Environment("PORT") = "8170"
         Server = Process.Start(info)
+        Dim probe As New HttpClient
         For i = 1 To 60
             Try
-                If Client.GetAsync("WebForm2.aspx").Result.IsSuccessStatusCode Then Exit For
+                If probe.GetAsync("http://127.0.0.1:8170/WebForm1.aspx").Result.IsSuccessStatusCode Then Exit For
             Catch
             End Try
             Threading.Thread.Sleep(500)
@@ -29,14 +29,13 @@ End Class
 
 Public Class SiteTests
     Implements IClassFixture(Of Site)
-    ReadOnly Client As HttpClient
-
-    Public Sub New(site As Site)
-        Client = site.Client
-    End Sub
+    ' A new client, and so no log-in cookie, for each test.
+    ReadOnly Client As New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False}) With {.BaseAddress = New Uri("http://127.0.0.1:8170/")}
 
     <Fact>
-    Public Sub WebForm2AnswersItsPage()
+    Public Sub WebForm2AnswersOnlyAfterTheLogIn()
+        Assert.Contains("/WebForm1.aspx?ReturnUrl=", Client.GetAsync("WebForm2.aspx").Result.Headers.Location.OriginalString)
+        LogIn("<password>")
         Dim answer = Client.GetAsync("WebForm2.aspx").Result
         Assert.Equal(HttpStatusCode.OK, answer.StatusCode)
         Assert.Contains("<title>WebForm2</title>", answer.Content.ReadAsStringAsync().Result)
@@ -63,5 +62,6 @@ Public Class SiteTests
         Dim page = LogIn("wrong").Content.ReadAsStringAsync().Result
         Assert.Contains("value=""Guest"" name=""txtUser""", page)
         Assert.Contains("<input type=""text"" name=""txtPassword""", page)
+        Assert.Equal(HttpStatusCode.Found, Client.GetAsync("WebForm2.aspx").Result.StatusCode)
     End Sub
 End Class
